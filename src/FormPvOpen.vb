@@ -1,0 +1,2 @@
+Class FormPvOpen
+End Class
