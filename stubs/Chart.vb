@@ -124,8 +124,12 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
                 For Each v As Double In Steps(.AxisY.Interval, y)
                     e.Graphics.DrawLine(GridPen(.AxisY.MajorGrid), plot.Left, toY(v), plot.Right, toY(v))
                 Next
+                Dim labelEnd As Single = 0  ' a label that would overlap the one before is left out
                 For Each v As Double In Steps(.AxisX.LabelStyle.Interval, x)
-                    e.Graphics.DrawString(v.ToString(), Font, Brushes.Black, toX(v) - 12, plot.Bottom + 4)
+                    Dim size As SizeF = e.Graphics.MeasureString(v.ToString(), Font)
+                    If toX(v) - size.Width / 2 < labelEnd Then Continue For
+                    e.Graphics.DrawString(v.ToString(), Font, Brushes.Black, toX(v) - size.Width / 2, plot.Bottom + 4)
+                    labelEnd = toX(v) + size.Width / 2
                 Next
                 For Each v As Double In Steps(.AxisY.LabelStyle.Interval, y)
                     e.Graphics.DrawString(v.ToString(), Font, Brushes.Black, 2, toY(v) - 6)
