@@ -11,7 +11,7 @@ Public Class UnitTests
     <Fact>
     Public Sub TheRightAnswerUnlocksTheUnitAndIsTrustedFromThenOn()
         Run(Sub()
-                IO.Directory.Delete(IO.Path.GetDirectoryName(TrustFile), True)
+                If IO.File.Exists(TrustFile) Then IO.Directory.Delete(IO.Path.GetDirectoryName(TrustFile), True)
                 Plug(trusted:=False)
                 Dim ask As FormUsernamePassword = UnlockAsked()
                 Assert.Equal("", IO.File.ReadAllText(TrustFile))
