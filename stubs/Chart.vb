@@ -118,12 +118,16 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             Dim toY As Func(Of Double, Single) = Function(v) CSng(plot.Bottom - (v - y(0)) / (y(1) - y(0)) * plot.Height)
 
             With ChartAreas(0)
-                For Each v As Double In Steps(.AxisX.Interval, x)
-                    e.Graphics.DrawLine(GridPen(.AxisX.MajorGrid), toX(v), plot.Top, toX(v), plot.Bottom)
-                Next
-                For Each v As Double In Steps(.AxisY.Interval, y)
-                    e.Graphics.DrawLine(GridPen(.AxisY.MajorGrid), plot.Left, toY(v), plot.Right, toY(v))
-                Next
+                Using grid As Pen = GridPen(.AxisX.MajorGrid)
+                    For Each v As Double In Steps(.AxisX.Interval, x)
+                        e.Graphics.DrawLine(grid, toX(v), plot.Top, toX(v), plot.Bottom)
+                    Next
+                End Using
+                Using grid As Pen = GridPen(.AxisY.MajorGrid)
+                    For Each v As Double In Steps(.AxisY.Interval, y)
+                        e.Graphics.DrawLine(grid, plot.Left, toY(v), plot.Right, toY(v))
+                    Next
+                End Using
                 Dim labelEnd As Single = 0  ' a label that would overlap the one before is left out
                 For Each v As Double In Steps(.AxisX.LabelStyle.Interval, x)
                     Dim size As SizeF = e.Graphics.MeasureString(v.ToString(), Font)
