@@ -49,24 +49,24 @@ Module device_mod
             '------------------------------------------------
             ' Static advance angle (2 byte)
             '------------------------------------------------
-            Form1.StaticAngle.Text = Convert16StrToDec(dataString.Substring(32, 4)) / 10
+            Form1.StaticAngle.Value = Convert16StrToDec(dataString.Substring(32, 4)) / 10
 
             '------------------------------------------------
             ' Revolution limit (4 byte)
             '------------------------------------------------
-            Form1.RevLimit1.Text = Convert16StrToDec(dataString.Substring(36, 4))
+            Form1.RevLimit1.Value = Convert16StrToDec(dataString.Substring(36, 4))
             ' Offsets 36 and 40 are REV_LIMIT_1_ADDR and REV_LIMIT_2_ADDR times 2.
-            Form1.RevLimit2.Text = Convert16StrToDec(dataString.Substring(40, 4))
+            Form1.RevLimit2.Value = Convert16StrToDec(dataString.Substring(40, 4))
 
             '------------------------------------------------
             ' selected map and number of points
             '------------------------------------------------
 
-            Form1.IgnitionMap.Text = ConvertStrToDec(dataString.Substring(46, 2))
+            Form1.IgnitionMap.Value = ConvertStrToDec(dataString.Substring(46, 2))
             ' Characters 44..45 (DELAY_COMP_ADDR) are not read. Offsets 46, 48 and 50 are
             ' addresses 23, 24 and 25.
-            Form1.NrIgnPointsMap1.Text = ConvertStrToDec(dataString.Substring(48, 2))
-            Form1.NrIgnPointsMap2.Text = ConvertStrToDec(dataString.Substring(50, 2))
+            Form1.NrIgnPointsMap1.Value = ConvertStrToDec(dataString.Substring(48, 2))
+            Form1.NrIgnPointsMap2.Value = ConvertStrToDec(dataString.Substring(50, 2))
 
 
             ' Each map is 20 two-byte values, and point i starts at string offset (address + 2i) ×
@@ -107,7 +107,7 @@ Module device_mod
 
             ' Advance is a signed byte in tenths of a degree. Any nonzero map switch byte checks
             ' the box.
-            Form1.Advance.Text = ConvertStrToSignedDec(dataString.Substring(ADVANCE_ADDR * 2, 2)) / 10
+            Form1.Advance.Value = ConvertStrToSignedDec(dataString.Substring(ADVANCE_ADDR * 2, 2)) / 10
             Form1.MapSwitch.Checked = ConvertStrToDec(dataString.Substring(IGN_MAP_SW_ENABLE_ADDR * 2, 2))
 
             ' compensation map

@@ -101,6 +101,21 @@ Public Class UnitTests
                 Assert.Equal(800 + 7 * 450, Point(Form.Ign1Rpm.Rpm, 7).Value)
                 Assert.Equal(42D, Point(Form.Ign1Angle.Angle, 20).Value)
                 Assert.Equal(18D, Point(Form.CompensationAngle.Angle, 4).Value)
+
+                ' A second Read of a changed unit shows its settings, and Write sends what is shown.
+                eeprom = IO.File.ReadAllBytes(IO.Path.Combine(unit, "eeprom.bin"))
+                eeprom(REV_LIMIT_1_ADDR) = 10250 And &HFF
+                eeprom(REV_LIMIT_1_ADDR + 1) = 10250 >> 8
+                eeprom(NR_IGN_POINTS_1_ADDR) = 8
+                eeprom(ADVANCE_ADDR) = 15
+                IO.File.WriteAllBytes(IO.Path.Combine(unit, "eeprom.bin"), eeprom)
+                Form.ButtonRead.PerformClick()
+                Assert.Equal(10250D, Form.RevLimit1.Value)
+                Assert.Equal(8D, Form.NrIgnPointsMap1.Value)
+                Assert.Equal(1.5D, Form.Advance.Value)
+                IO.File.Delete(IO.Path.Combine(unit, "eeprom.bin"))
+                Form.ButtonWrite.PerformClick()
+                Assert.Equal(eeprom.Take(LAST_AVR_ADDR), IO.File.ReadAllBytes(IO.Path.Combine(unit, "eeprom.bin")).Take(LAST_AVR_ADDR))
             End Sub)
     End Sub
 
