@@ -245,7 +245,7 @@ Public Class ClassDrawIgnMap
             If x = 2 Then NewNumericUpDown.Value = 40
             If x = 3 Then NewNumericUpDown.Value = 50
             If x = 4 Then NewNumericUpDown.Value = 60
-            If x = 5 Then NewNumericUpDown.Value = 50
+            If x = 5 Then NewNumericUpDown.Value = 65
             If x = 6 Then NewNumericUpDown.Value = 70
             If x = 7 Then NewNumericUpDown.Value = 100
 

@@ -46,7 +46,7 @@ Module Func_mod
 
     Public Function Convert16StrToDec(ByVal Str As String) As UInt32  '4 znaky 2 byte
         Dim newStr As String = Str.Substring(2, 2) & Str.Substring(0, 2)
-        Return Convert.ToInt16(newStr, 16)
+        Return Convert.ToUInt16(newStr, 16)
     End Function
 
     Public Function Convert16StrToSignedDec(ByVal str As String) As Int16 ' 2 byte
@@ -80,7 +80,7 @@ Module Func_mod
             AVR_SetAddress(&H0)   'nastav na 0
             If comErr = 1 Then Exit Do
 
-            Dim i As Byte
+            Dim i As UInt32
             For i = 1 To loops
                 Form1.ProgressBar.Value = (i / loops * 100)
                 EepValue = EepValue & AVR_ReadEepromBlock()

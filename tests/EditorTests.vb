@@ -100,6 +100,7 @@ Public Class EditorTests
     Public Sub ConversionsKeepTheUnitsByteOrderAndSign()
         Assert.Equal("3412", Convert16DecToStr(&H1234))
         Assert.Equal(&H1234UI, Convert16StrToDec("3412"))
+        Assert.Equal(&H8000UI, Convert16StrToDec("0080"))
         Assert.Equal("FBFF", Convert16SignedDecToStr(-5))
         Assert.Equal(-5S, Convert16StrToSignedDec("FBFF"))
         Assert.Equal("F3", ConvertSignedDecToStr(-13))
