@@ -70,25 +70,25 @@ Module ChartMode
         Dim MaxRpm2 As UShort = 0
 
         Dim ClassDrawIgnMapEntry As DalveLin.ClassDrawIgnMap
-        Dim RpmEntry As NumericUpDown
+        Dim PointEntry As NumericUpDown
 
         Try 'Protect against Control disposing
             'Determine MaxRpm of Map1
             ClassDrawIgnMapEntry = Form1.Ign1Rpm
             ' The last used entry is taken as this map's highest speed. If the lookup throws, that
             ' map's maximum stays 0.
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(Form1.NrIgnPointsMap1.Value)
-            If RpmEntry.Value > MaxRpm Then
-                MaxRpm1 = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(Form1.NrIgnPointsMap1.Value)
+            If PointEntry.Value > MaxRpm Then
+                MaxRpm1 = Convert.ToUInt16(PointEntry.Value)
             End If
         Catch
         End Try
         Try 'Protect against Control disposing
             'Determine MaxRpm of Map2
             ClassDrawIgnMapEntry = Form1.Ign2Rpm
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(Form1.NrIgnPointsMap2.Value)
-            If RpmEntry.Value > MaxRpm2 Then
-                MaxRpm2 = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(Form1.NrIgnPointsMap2.Value)
+            If PointEntry.Value > MaxRpm2 Then
+                MaxRpm2 = Convert.ToUInt16(PointEntry.Value)
             End If
         Catch
         End Try
@@ -103,8 +103,8 @@ Module ChartMode
         'Map1 RPM data
         ClassDrawIgnMapEntry = Form1.Ign1Rpm
         For i As Byte = 1 To Form1.NrIgnPointsMap1.Value
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(i)
-            Rpm(i) = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(i)
+            Rpm(i) = Convert.ToUInt16(PointEntry.Value)
         Next
 
         Rpm(0) = 0
@@ -130,8 +130,8 @@ Module ChartMode
         'Map1 Angle data
         ClassDrawIgnMapEntry = Form1.Ign1Angle
         For i As Byte = 1 To Form1.NrIgnPointsMap1.Value
-            RpmEntry = ClassDrawIgnMapEntry.Angle(i)
-            Angle(i) = RpmEntry.Value
+            PointEntry = ClassDrawIgnMapEntry.Angle(i)
+            Angle(i) = PointEntry.Value
         Next
 
         ' The first angle is repeated at rpm 0, so the curve starts flat from the left edge.
@@ -154,8 +154,8 @@ Module ChartMode
         'Map2 RPM data
         ClassDrawIgnMapEntry = Form1.Ign2Rpm
         For i As Byte = 1 To Form1.NrIgnPointsMap2.Value
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(i)
-            Rpm(i) = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(i)
+            Rpm(i) = Convert.ToUInt16(PointEntry.Value)
         Next
 
         Rpm(0) = 0
@@ -175,8 +175,8 @@ Module ChartMode
         'Map2 ANGLE data
         ClassDrawIgnMapEntry = Form1.Ign2Angle
         For i As Byte = 1 To Form1.NrIgnPointsMap2.Value
-            RpmEntry = ClassDrawIgnMapEntry.Angle(i)
-            Angle(i) = RpmEntry.Value
+            PointEntry = ClassDrawIgnMapEntry.Angle(i)
+            Angle(i) = PointEntry.Value
         Next
 
         Angle(0) = Angle(1)
@@ -195,27 +195,27 @@ Module ChartMode
 
 
     Public Sub DrawCompensationChart()
-        Dim Missing() As Decimal = New Decimal(21) {}
+        Dim Angle() As Decimal = New Decimal(21) {}
         Dim Rpm() As UShort = New UShort(21) {}  '21 is the maximum value
         Dim MaxRpm As UShort = 0
 
         Dim ClassDrawIgnMapEntry As DalveLin.ClassDrawIgnMap
-        Dim RpmEntry As NumericUpDown
+        Dim PointEntry As NumericUpDown
 
         Try 'Protect against Control disposing
             ClassDrawIgnMapEntry = Form1.CompensationRpm
             ' The compensation map always has 20 points, so entry 20 gives its highest speed.
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(20)
-            If RpmEntry.Value > MaxRpm Then
-                MaxRpm = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(20)
+            If PointEntry.Value > MaxRpm Then
+                MaxRpm = Convert.ToUInt16(PointEntry.Value)
             End If
         Catch
         End Try
 
         ClassDrawIgnMapEntry = Form1.CompensationRpm
         For i As Byte = 1 To 20
-            RpmEntry = ClassDrawIgnMapEntry.Rpm(i)
-            Rpm(i) = Convert.ToUInt16(RpmEntry.Value)
+            PointEntry = ClassDrawIgnMapEntry.Rpm(i)
+            Rpm(i) = Convert.ToUInt16(PointEntry.Value)
         Next
 
         Rpm(0) = 0
@@ -227,17 +227,17 @@ Module ChartMode
 
         ClassDrawIgnMapEntry = Form1.CompensationAngle
         For i As Byte = 1 To 20
-            RpmEntry = ClassDrawIgnMapEntry.Angle(i)
-            Missing(i) = RpmEntry.Value
+            PointEntry = ClassDrawIgnMapEntry.Angle(i)
+            Angle(i) = PointEntry.Value
         Next
 
         ' The first and last values are repeated at rpm 0 and at MaxRpm + 500, so the curve
         ' reaches both axis ends flat.
-        Missing(0) = Missing(1)
-        Missing(21) = Missing(20)
+        Angle(0) = Angle(1)
+        Angle(21) = Angle(20)
 
         ' data binding
-        Form1.Chart2.Series("Compensation Map").Points.DataBindXY(Rpm, Missing)
+        Form1.Chart2.Series("Compensation Map").Points.DataBindXY(Rpm, Angle)
 
     End Sub
 
