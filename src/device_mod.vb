@@ -49,60 +49,58 @@ Module device_mod
             '------------------------------------------------
             ' Static advance angle (2 byte)
             '------------------------------------------------
-            Form1.StaticAngle.Value = Convert16StrToDec(dataString.Substring(32, 4)) / 10
+            Form1.StaticAngle.Value = Convert16StrToDec(dataString.Substring(STATIC_ANGLE_ADDR * 2, 4)) / 10
 
             '------------------------------------------------
             ' Revolution limit (4 byte)
             '------------------------------------------------
-            Form1.RevLimit1.Value = Convert16StrToDec(dataString.Substring(36, 4))
-            ' Offsets 36 and 40 are REV_LIMIT_1_ADDR and REV_LIMIT_2_ADDR times 2.
-            Form1.RevLimit2.Value = Convert16StrToDec(dataString.Substring(40, 4))
+            Form1.RevLimit1.Value = Convert16StrToDec(dataString.Substring(REV_LIMIT_1_ADDR * 2, 4))
+            Form1.RevLimit2.Value = Convert16StrToDec(dataString.Substring(REV_LIMIT_2_ADDR * 2, 4))
 
             '------------------------------------------------
             ' selected map and number of points
             '------------------------------------------------
 
-            Form1.IgnitionMap.Value = ConvertStrToDec(dataString.Substring(46, 2))
-            ' Characters 44..45 (DELAY_COMP_ADDR) are not read. Offsets 46, 48 and 50 are
-            ' addresses 23, 24 and 25.
-            Form1.NrIgnPointsMap1.Value = ConvertStrToDec(dataString.Substring(48, 2))
-            Form1.NrIgnPointsMap2.Value = ConvertStrToDec(dataString.Substring(50, 2))
+            Form1.IgnitionMap.Value = ConvertStrToDec(dataString.Substring(SELECTED_IGN_MAP_ADDR * 2, 2))
+            ' Characters 44..45 (DELAY_COMP_ADDR) are not read.
+            Form1.NrIgnPointsMap1.Value = ConvertStrToDec(dataString.Substring(NR_IGN_POINTS_1_ADDR * 2, 2))
+            Form1.NrIgnPointsMap2.Value = ConvertStrToDec(dataString.Substring(NR_IGN_POINTS_2_ADDR * 2, 2))
 
 
             ' Each map is 20 two-byte values, and point i starts at string offset (address + 2i) ×
             ' 2. For example, map 1 point 3 is at (26+6)×2 = 64. Angles are stored in tenths of a
             ' degree, so 155 shows as 15.5.
-            Dim IgnAngleMap1 As UInt16 = IGN_MAP1_ANGLE_ADDR
-            Dim myNum As ClassDrawIgnMap = Form1.Ign1Angle
+            Dim mapAddr As UInt16 = IGN_MAP1_ANGLE_ADDR
+            Dim mapLine As ClassDrawIgnMap = Form1.Ign1Angle
             ' angles points
             For i As Byte = 0 To 19
                 ' Item(i + 1) is used because the Collection is 1-based.
-                Dim n As NumericUpDown = myNum.Angle.Item(i + 1)
-                n.Value = Convert16StrToDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4)) / 10
+                Dim n As NumericUpDown = mapLine.Angle.Item(i + 1)
+                n.Value = Convert16StrToDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4)) / 10
             Next
 
-            IgnAngleMap1 = IGN_MAP2_ANGLE_ADDR
-            myNum = Form1.Ign2Angle
+            mapAddr = IGN_MAP2_ANGLE_ADDR
+            mapLine = Form1.Ign2Angle
             ' angles points
             For i As Byte = 0 To 19
-                Dim n As NumericUpDown = myNum.Angle.Item(i + 1)
-                n.Value = Convert16StrToDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4)) / 10
+                Dim n As NumericUpDown = mapLine.Angle.Item(i + 1)
+                n.Value = Convert16StrToDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4)) / 10
             Next
 
-            IgnAngleMap1 = IGN_MAP1_REV_ADDR
-            myNum = Form1.Ign1Rpm
+            mapAddr = IGN_MAP1_REV_ADDR
+            mapLine = Form1.Ign1Rpm
             ' revolutions point
             For i As Byte = 0 To 19
-                Dim n As NumericUpDown = myNum.Rpm.Item(i + 1)
-                n.Value = Convert16StrToDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4))
+                Dim n As NumericUpDown = mapLine.Rpm.Item(i + 1)
+                n.Value = Convert16StrToDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4))
             Next
 
-            IgnAngleMap1 = IGN_MAP2_REV_ADDR
-            myNum = Form1.Ign2Rpm
+            mapAddr = IGN_MAP2_REV_ADDR
+            mapLine = Form1.Ign2Rpm
             ' revolutions point
             For i As Byte = 0 To 19
-                Dim n As NumericUpDown = myNum.Rpm.Item(i + 1)
-                n.Value = Convert16StrToDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4))
+                Dim n As NumericUpDown = mapLine.Rpm.Item(i + 1)
+                n.Value = Convert16StrToDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4))
             Next
 
             ' Advance is a signed byte in tenths of a degree. Any nonzero map switch byte checks
@@ -111,21 +109,21 @@ Module device_mod
             Form1.MapSwitch.Checked = ConvertStrToDec(dataString.Substring(IGN_MAP_SW_ENABLE_ADDR * 2, 2))
 
             ' compensation map
-            IgnAngleMap1 = COMPENSATION_MAP_ANGLE_ADDR
-            myNum = Form1.CompensationAngle
+            mapAddr = COMPENSATION_MAP_ANGLE_ADDR
+            mapLine = Form1.CompensationAngle
             ' angles points
             For i As Byte = 0 To 19
-                Dim n As NumericUpDown = myNum.Angle.Item(i + 1)
+                Dim n As NumericUpDown = mapLine.Angle.Item(i + 1)
                 ' Compensation angles are read as signed values, so negative tenths are accepted.
-                n.Value = Convert16StrToSignedDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4)) / 10
+                n.Value = Convert16StrToSignedDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4)) / 10
             Next
 
-            IgnAngleMap1 = COMPENSATION_MAP_REV_ADDR
-            myNum = Form1.CompensationRpm
+            mapAddr = COMPENSATION_MAP_REV_ADDR
+            mapLine = Form1.CompensationRpm
             ' revolutions point
             For i As Byte = 0 To 19
-                Dim n As NumericUpDown = myNum.Rpm.Item(i + 1)
-                n.Value = Convert16StrToDec(dataString.Substring((IgnAngleMap1 + (i * 2)) * 2, 4))
+                Dim n As NumericUpDown = mapLine.Rpm.Item(i + 1)
+                n.Value = Convert16StrToDec(dataString.Substring((mapAddr + (i * 2)) * 2, 4))
             Next
 
         Catch
@@ -168,35 +166,35 @@ Module device_mod
             dataStr += ConvertDecToStr(Form1.NrIgnPointsMap1.Value)
             dataStr += ConvertDecToStr(Form1.NrIgnPointsMap2.Value)
 
-            Dim myNum As ClassDrawIgnMap = Form1.Ign1Angle
+            Dim mapLine As ClassDrawIgnMap = Form1.Ign1Angle
             Dim n As NumericUpDown
 
             ' ignition angles points
             For i As Byte = 0 To 19
-                n = myNum.Angle.Item(i + 1)
+                n = mapLine.Angle.Item(i + 1)
                 ' The value times 10 gives tenths, so 15.5 becomes 155.
                 dataStr += Convert16DecToStr(n.Value * 10)
             Next
 
-            myNum = Form1.Ign2Angle
+            mapLine = Form1.Ign2Angle
             ' 2nd map
             For i As Byte = 0 To 19
-                n = myNum.Angle.Item(i + 1)
+                n = mapLine.Angle.Item(i + 1)
                 dataStr += Convert16DecToStr(n.Value * 10)
             Next
 
-            myNum = Form1.Ign1Rpm
+            mapLine = Form1.Ign1Rpm
             ' ignition revolutions points
             For i As Byte = 0 To 19
-                n = myNum.Rpm.Item(i + 1)
+                n = mapLine.Rpm.Item(i + 1)
                 dataStr += Convert16DecToStr(n.Value)
             Next
 
             ' 2nd map
-            myNum = Form1.Ign2Rpm
+            mapLine = Form1.Ign2Rpm
             ' ignition revolutions points
             For i As Byte = 0 To 19
-                n = myNum.Rpm.Item(i + 1)
+                n = mapLine.Rpm.Item(i + 1)
                 dataStr += Convert16DecToStr(n.Value)
             Next
 
@@ -208,16 +206,16 @@ Module device_mod
             dataStr += ConvertDecToStr(Form1.MapSwitch.Checked)
 
             ' compensation angles
-            myNum = Form1.CompensationAngle
+            mapLine = Form1.CompensationAngle
             For i As Byte = 0 To 19
-                n = myNum.Angle.Item(i + 1)
+                n = mapLine.Angle.Item(i + 1)
                 dataStr += Convert16SignedDecToStr(n.Value * 10)
             Next
 
             ' compensation revs
-            myNum = Form1.CompensationRpm
+            mapLine = Form1.CompensationRpm
             For i As Byte = 0 To 19
-                n = myNum.Rpm.Item(i + 1)
+                n = mapLine.Rpm.Item(i + 1)
                 dataStr += Convert16DecToStr(n.Value)
             Next
 
@@ -295,18 +293,18 @@ Module device_mod
         ' Returns 1 when any adjacent pair among the first NrIgnPointsMap1 rpm points is not
         ' strictly rising; equal neighbours count as a failure. Otherwise it returns 0. Points
         ' beyond that count are not checked, and with one point nothing is compared.
-        Dim myNum As ClassDrawIgnMap
+        Dim mapLine As ClassDrawIgnMap
         Dim n As NumericUpDown
         Dim Val1, Val2 As Integer
         Dim Value As Byte = 0
-        myNum = Form1.Ign1Rpm
+        mapLine = Form1.Ign1Rpm
 
         ' ignition revolutions points
         For i As Byte = 1 To Form1.NrIgnPointsMap1.Value - 1
             ' Item(i) and Item(i + 1) are points i and i+1 in 1-based numbering.
-            n = myNum.Rpm.Item(i)
+            n = mapLine.Rpm.Item(i)
             Val1 = n.Value
-            n = myNum.Rpm.Item(i + 1)
+            n = mapLine.Rpm.Item(i + 1)
             Val2 = n.Value
             If Not (Val1 < Val2) Then
                 Value = 1
@@ -322,17 +320,17 @@ Module device_mod
     Public Function ControlRpmPointsMap2()
         ' Applies the same strictly-rising check to map 2, limited to the first NrIgnPointsMap2
         ' points.
-        Dim myNum As ClassDrawIgnMap
+        Dim mapLine As ClassDrawIgnMap
         Dim n As NumericUpDown
         Dim Val1, Val2 As Integer
         Dim Value As Byte = 0
-        myNum = Form1.Ign2Rpm
+        mapLine = Form1.Ign2Rpm
 
         ' ignition revolutions points
         For i As Byte = 1 To Form1.NrIgnPointsMap2.Value - 1
-            n = myNum.Rpm.Item(i)
+            n = mapLine.Rpm.Item(i)
             Val1 = n.Value
-            n = myNum.Rpm.Item(i + 1)
+            n = mapLine.Rpm.Item(i + 1)
             Val2 = n.Value
             If Not (Val1 < Val2) Then
                 Value = 1
