@@ -28,8 +28,8 @@ Public Class ClassDrawIgnMap
             ' A step of 0.1 with one decimal place gives tenths of a degree, which is the
             ' resolution stored in the calibration as value times 10.
             NewNumericUpDown.Increment = 0.1
-            NewNumericUpDown.Maximum = 85
-            NewNumericUpDown.Minimum = 0
+            NewNumericUpDown.Maximum = MaxIgnAngle
+            NewNumericUpDown.Minimum = MinIgnAngle
             NewNumericUpDown.DecimalPlaces = 1
             NewNumericUpDown.Width = componentWidth
             NewNumericUpDown.Height = componentHeight
@@ -304,7 +304,6 @@ Public Class ClassDrawIgnMap
         For x As Integer = 0 To NrOfControls - 1
 
             Dim NewLabel As New Label
-            Dim s As String = ""
             NewLabel.Font = New Drawing.Font(0, 8)
             NewLabel.Width = componentWidth
             NewLabel.Height = 13
@@ -312,8 +311,7 @@ Public Class ClassDrawIgnMap
             NewLabel.Top = top
             NewLabel.TextAlign = ContentAlignment.MiddleCenter
             ' The Integer is converted to a String implicitly, so x=0 shows "1".
-            s = x + 1
-            NewLabel.Text = s
+            NewLabel.Text = x + 1
             forma.Controls.Add(NewLabel)
         Next
     End Sub
