@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1 to 3: the calibration editor, its charts and map tools, and the rules they rest on.
+''' The calibration editor, its charts and map tools, and the rules they rest on.
 ''' </summary>
 Public Class EditorTests
     Private Shared Function Bound(ByVal chart As DataVisualization.Charting.Chart, ByVal series As String) As DataVisualization.Charting.DataPointCollection

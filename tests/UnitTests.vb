@@ -1,6 +1,5 @@
 ''' <summary>
-''' Jobs 4 to 9: the unit on the link, through Form1 as the program joins it, and the rules they
-''' rest on.
+''' The unit on the link, through Form1 as the program joins it, and the rules they rest on.
 ''' </summary>
 Public Class UnitTests
     Private Shared Function UnlockAsked() As FormUsernamePassword
